@@ -186,7 +186,7 @@ Public Class Form1
                         On Error Resume Next
                         ' If only one DNS server is listed, index 1 fails and this row is skipped.
                         ComputerStatsList.Rows.Add("DNS Server 2", .DNSServerSearchOrder(1))
-                        ComputerStatsList.Rows.Add("MAC", .MACAddress(0))
+                        ComputerStatsList.Rows.Add("MAC", .MACAddress)
                     End If
                 End With
                 ComputerStatsList.Rows.Add("", "")
