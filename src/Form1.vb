@@ -117,7 +117,7 @@ Public Class Form1
                 uptimeInHours = DateDiff("h", objSWbemDateTime.GetVarDate, Now())
                 uptimeInMinutes = DateDiff("n", objSWbemDateTime.GetVarDate, Now())
                 LngBaseDate = objSWbemDateTime.GetVarDate
-                Dim Format As String = "ddd MMM d yyyy H:mm:ss tt"
+                Dim Format As String = "ddd MMM d yyyy h:mm:ss tt"
                 ComputerStatsList.Rows.Add("Last Boot-up", LngBaseDate.ToString(Format))
                 ComputerStatsList.Rows.Add("Computer Up-Time", uptimeInDays & " days / " & uptimeInHours & " hours / " & uptimeInMinutes & " mins ")
 
@@ -146,12 +146,12 @@ Public Class Form1
         If colItems.Count > 0 Then
             For Each objItem In colItems
                 With objItem
-                    If Not (.DeviceID = "") Then
+                    If Not IsDBNull(.FreeSpace) Then
                         ComputerStatsList.Rows.Add("Drive: " & .DeviceID & " Free", Math.Round(.FreeSpace / 1024 / 1024 / 1024, 2) & " gb free")
                     Else
                         ComputerStatsList.Rows.Add("Drive: " & .DeviceID & " Free", "N/A")
                     End If
-                    If Not (.DeviceID = "") Then
+                    If Not IsDBNull(.size) Then
                         ComputerStatsList.Rows.Add("Drive: " & .DeviceID & " Capacity", Math.Round(.size / 1024 / 1024 / 1024, 2) & " gb total")
                     Else
                         ComputerStatsList.Rows.Add("Drive: " & .DeviceID & " Capacity", "N/A")
@@ -174,8 +174,8 @@ Public Class Form1
                         ComputerStatsList.Rows.Add("IP Address", .IPAddress(0))
                         ComputerStatsList.Rows.Add("Subnet Mask", .IPSubnet(0))
                         ' InStr gives a nonzero position when a dot is present, so only a dotted
-                        ' gateway address is listed.
-                        If InStr(.DefaultIPGateway(0), ".") Then
+                        ' gateway address is listed; an adapter with no gateway (DBNull) shows None.
+                        If Not IsDBNull(.DefaultIPGateway) AndAlso InStr(.DefaultIPGateway(0), ".") Then
                             ComputerStatsList.Rows.Add("Default Gateway", .DefaultIPGateway(0))
                             On Error Resume Next
                         Else

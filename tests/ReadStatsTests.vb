@@ -42,7 +42,7 @@ Public Class ReadStatsTests
             Dim available = Val(General(form, "Available Memory"))
             Assert.Equal(installed - available, Val(General(form, "Used Memory")), 2)
 
-            Dim bootTime = Date.ParseExact(General(form, "Last Boot-up"), "ddd MMM d yyyy H:mm:ss tt", Nothing)
+            Dim bootTime = Date.ParseExact(General(form, "Last Boot-up"), "ddd MMM d yyyy h:mm:ss tt", Nothing)
             Dim upTime = General(form, "Computer Up-Time").Split("/"c).Select(Function(figure) Val(figure)).ToArray()
             Assert.InRange(DateDiff("n", bootTime, Now) - upTime(2), 0, 1)
             Assert.InRange(upTime(2) \ 60 - upTime(1), 0, 1)
