@@ -2,11 +2,11 @@ Imports System.IO
 
 Public Class Form1
 
-    Private Sub ComputerStatsForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub
 
-    Private Sub ComputerStatsForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
     End Sub
 
@@ -14,7 +14,7 @@ Public Class Form1
     ''' Fills the General grid from the computer, operating system, processor, disk and network WMI
     ''' classes. It then fills the Processes grid from Win32_Process.
     ''' </summary>
-    Private Sub PullSystem_Click(sender As Object, e As EventArgs) Handles PullStats.Click
+    Private Sub PullStats_Click(sender As Object, e As EventArgs) Handles PullStats.Click
         Dim strComputerRole As String
         Dim strThermalState As String
         Dim outputTemp As String
@@ -240,7 +240,7 @@ Public Class Form1
     ''' Writes the computer table, a separator line, then the process table to a fixed path. It then
     ''' opens the file and its folder.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles ExportToCSVButton.Click
+    Private Sub ExportToCSVButton_Click(sender As Object, e As EventArgs) Handles ExportToCSVButton.Click
         ' Get the header names
         Dim columnHeaders As String() = ComputerStatsList.Columns.Cast(Of DataGridViewColumn) _
                                         .Select(Function(header) header.HeaderText).ToArray()
