@@ -17,7 +17,7 @@ Public Class Form1
     Private Sub PullStats_Click(sender As Object, e As EventArgs) Handles PullStats.Click
         Dim strComputerRole As String
         Dim strThermalState As String
-        Dim outputTemp As String
+        Dim memoryInGb As String
         Dim objSWbemDateTime As Object
         ' Used below to turn the boot time string into a Date.
         objSWbemDateTime = CreateObject("WbemScripting.SWbemDateTime")
@@ -85,7 +85,7 @@ Public Class Form1
                 ComputerStatsList.Rows.Add("", "")
                 ' TotalPhysicalMemory is in bytes. For example, 17,179,869,184 / 1024³ = 16.
                 ComputerStatsList.Rows.Add("Installed Usable Memory", Math.Round(.TotalPhysicalMemory / 1024 / 1024 / 1024, 2) & " gb")
-                outputTemp = Math.Round(.TotalPhysicalMemory / 1024 / 1024 / 1024, 2)
+                memoryInGb = Math.Round(.TotalPhysicalMemory / 1024 / 1024 / 1024, 2)
             End With
 
         Next
@@ -96,9 +96,9 @@ Public Class Form1
             With objItemtwo
                 ' FreePhysicalMemory is in kilobytes, so two divisions give gigabytes. For
                 ' example, 16 total minus 4,194,304 KB free shows 12 used. This relies on
-                ' outputTemp already holding the total from the computer-system loop.
-                outputTemp = outputTemp - Math.Round(.FreePhysicalMemory / 1024 / 1024, 2)
-                ComputerStatsList.Rows.Add("Used Memory", outputTemp & " gb")
+                ' memoryInGb already holding the total from the computer-system loop.
+                memoryInGb = memoryInGb - Math.Round(.FreePhysicalMemory / 1024 / 1024, 2)
+                ComputerStatsList.Rows.Add("Used Memory", memoryInGb & " gb")
                 ComputerStatsList.Rows.Add("Available Memory", Math.Round(.FreePhysicalMemory / 1024 / 1024, 2) & " gb")
                 ComputerStatsList.Rows.Add("", "")
                 ComputerStatsList.Rows.Add("Windows OS", .Name)
@@ -107,7 +107,7 @@ Public Class Form1
                 ' LastBootUpTime arrives as a WMI datetime string. SWbemDateTime parses it, and
                 ' GetVarDate returns it as a local Date.
                 objSWbemDateTime.value = .LastBootUpTime
-                Dim LngBaseDate As Date
+                Dim lastBootUp As Date
                 Dim uptimeInDays As Long
                 Dim uptimeInHours As Long
                 Dim uptimeInMinutes As Long
@@ -116,9 +116,8 @@ Public Class Form1
                 uptimeInDays = DateDiff("d", objSWbemDateTime.GetVarDate, Now())
                 uptimeInHours = DateDiff("h", objSWbemDateTime.GetVarDate, Now())
                 uptimeInMinutes = DateDiff("n", objSWbemDateTime.GetVarDate, Now())
-                LngBaseDate = objSWbemDateTime.GetVarDate
-                Dim Format As String = "ddd MMM d yyyy h:mm:ss tt"
-                ComputerStatsList.Rows.Add("Last Boot-up", LngBaseDate.ToString(Format))
+                lastBootUp = objSWbemDateTime.GetVarDate
+                ComputerStatsList.Rows.Add("Last Boot-up", lastBootUp.ToString("ddd MMM d yyyy h:mm:ss tt"))
                 ComputerStatsList.Rows.Add("Computer Up-Time", uptimeInDays & " days / " & uptimeInHours & " hours / " & uptimeInMinutes & " mins ")
 
             End With
